@@ -240,7 +240,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
             ' Rows needed are one per tblSheet entry, one subtotal per file group, and one grand
             ' total when it is enabled. The ten columns (0 to 9) map to A to J; column 8 stays
             ' empty here and gets the rate formula later.
-            Dim tblWork(intUpper + g_cntModule + intAdd, g_cnsFldCnt) As Object
+            Dim tblWork(intUpper + g_cntFile + intAdd, g_cnsFldCnt) As Object
             Dim intIdxWork As Integer = 0, intValue As Integer = -1
             Dim strRecU As String = String.Empty, strCurrU As String = String.Empty
             ' End-of-data sentinel. The grouping loops stop when the key equals this value, so it

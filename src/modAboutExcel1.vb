@@ -128,8 +128,13 @@ Module modAboutExcel1
 		Dim objType As Type = Nothing
 		Try
 			'    Excel.Applicationが無くても全てのプロジェクトがコンパイルできてしまう
-			'    そのため、ここで探索(CreateObjectは使用不能)
-			objType = Type.GetTypeFromProgID(g_cnsExcelApplication)
+			'    そのため、ここで探索(CreateObjectは使用不能、アンマネージ起動の無い実行環境を除く)
+			Try
+				objType = Type.GetTypeFromProgID(g_cnsExcelApplication)
+			Catch excp As NotImplementedException
+				'    アンマネージ起動の無い実行環境(Mono)では、CreateObjectが生成したオブジェクトの型を使う
+				objType = CreateObject(g_cnsExcelApplication).GetType()
+			End Try
 			If objType Is Nothing Then
 				g_strFatalErrMSG = "Excelがインストールされていません。"
 				If blnDispFatalError Then
