@@ -298,7 +298,12 @@ Public Class frmExcelVBAMakeModuleList
             If Me.g_objOmitDoubleClick.CheckDoubleClick(False) = False Then
                 Dim sAppPath As String = FP_GET_AppPath()
                 Try
-                    System.Diagnostics.Process.Start(IO.Path.Combine(sAppPath, "ExcelVBAモジュール状況一覧.txt"))
+                    If Environment.OSVersion.Platform = PlatformID.Unix Then
+                        ' Mono のシェル実行では文書を開けないため、デスクトップの opener(xdg-open)に渡す
+                        System.Diagnostics.Process.Start("xdg-open", """" & IO.Path.Combine(sAppPath, "ExcelVBAモジュール状況一覧.txt") & """")
+                    Else
+                        System.Diagnostics.Process.Start(IO.Path.Combine(sAppPath, "ExcelVBAモジュール状況一覧.txt"))
+                    End If
                 Catch ex As Exception
                     Call MessageBox2.DialogShow(Me,
                                 ex.Message,

@@ -19,7 +19,7 @@ Public Class ScanJobTests
     End Sub
 
     ' EPPlus で VBA 付きのブックを作成(シート名 → コード名はシート順に Sheet1, Sheet2…)
-    Private Sub GP_MakeBook(strFile As String, tblSheetName() As String, ParamArray tblModule() As String)
+    Friend Shared Sub GP_MakeBook(strPath As String, tblSheetName() As String, ParamArray tblModule() As String)
         Using objPackage As New ExcelPackage()
             For Each strSheet In tblSheetName
                 objPackage.Workbook.Worksheets.Add(strSheet)
@@ -30,7 +30,7 @@ Public Class ScanJobTests
                                                          objPackage.Workbook.VbaProject.Modules.AddModule(tblModule(i + 1)))
                 objModule.Code = tblModule(i + 2)
             Next
-            objPackage.SaveAs(New FileInfo(Path.Combine(g_strRoot, strFile)))
+            objPackage.SaveAs(New FileInfo(strPath))
         End Using
     End Sub
 
@@ -63,11 +63,11 @@ Public Class ScanJobTests
     <Fact>
     Public Sub ScanListsEveryComponentWithCountsSubtotalsAndGrandTotal()
         Directory.CreateDirectory(Path.Combine(g_strRoot, "sub"))
-        GP_MakeBook("Book1.xlsm", {"一覧"},
+        GP_MakeBook(Path.Combine(g_strRoot, "Book1.xlsm"), {"一覧"},
                     "Module", "Module1", "Option Explicit" & vbCrLf & vbCrLf & "' 説明" & vbCrLf & "Sub A()" & vbCrLf & "    REM 注記" & vbCrLf & "    Dim REMARK As Integer" & vbCrLf & "End Sub" & vbCrLf,
                     "Class", "Class1", "Public X As Integer" & vbCrLf,
                     "Module", "Module0", "Option Explicit" & vbCrLf & "' 説明だけ" & vbCrLf & vbCrLf)
-        GP_MakeBook(Path.Combine("sub", "Book2.xlsm"), {"データ"}, "Module", "Module2", "Sub B()" & vbCrLf & "End Sub")
+        GP_MakeBook(Path.Combine(g_strRoot, "sub", "Book2.xlsm"), {"データ"}, "Module", "Module2", "Sub B()" & vbCrLf & "End Sub")
 
         Dim lstRow = FP_RunJob(True)
 
@@ -94,7 +94,7 @@ Public Class ScanJobTests
     Public Sub UnreadableFilesGiveErrorRowsWithSubtotalsAndTheRunGoesOn()
         File.WriteAllText(Path.Combine(g_strRoot, "Broken1.xlsm"), "ブックではない")
         File.WriteAllText(Path.Combine(g_strRoot, "Broken2.xlsm"), "ブックではない")
-        GP_MakeBook("Good.xlsm", {"一覧"})
+        GP_MakeBook(Path.Combine(g_strRoot, "Good.xlsm"), {"一覧"})
 
         Dim lstRow = FP_RunJob(False)
 
@@ -111,8 +111,8 @@ Public Class ScanJobTests
 
     <Fact>
     Public Sub ExtensionFilterFollowsTheCheckboxesInAnyLetterCase()
-        GP_MakeBook("Upper.XLSM", {"一覧"})
-        GP_MakeBook("Other.xlsx", {"一覧"})
+        GP_MakeBook(Path.Combine(g_strRoot, "Upper.XLSM"), {"一覧"})
+        GP_MakeBook(Path.Combine(g_strRoot, "Other.xlsx"), {"一覧"})
 
         Dim lstRow = FP_RunJob(False)
 
@@ -122,7 +122,7 @@ Public Class ScanJobTests
 
     <Fact>
     Public Sub FolderWithoutMatchingFilesGivesItsMessageAndNoExcel()
-        GP_MakeBook("Book.xlsm", {"一覧"})
+        GP_MakeBook(Path.Combine(g_strRoot, "Book.xlsm"), {"一覧"})
 
         Assert.Null(FP_RunJob(False, blnXlsm:=False))
         Assert.Equal("指定のフォルダには探索対象のファイルがありません。", g_objAnswer.Messages.Last())

@@ -20,6 +20,11 @@ Friend Class clsAnswerer
     End Sub
 
     Private Sub Timer_Tick(sender As Object, e As EventArgs)
+        ' フォルダの参照ダイアログは、タイトルを記録してキャンセルで閉じる
+        For Each objBrowser As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().DeclaringType Is GetType(CommonDialog)).ToArray()
+            Messages.Add("[" & objBrowser.Text & "]")
+            objBrowser.CancelButton.PerformClick()
+        Next
         For Each objDlg As dlgMessageBox2R In Application.OpenForms.OfType(Of dlgMessageBox2R).ToArray()
             If Not objDlg.Visible Then Continue For
             If Not g_dicAnswer.ContainsKey(objDlg) Then
@@ -29,9 +34,7 @@ Friend Class clsAnswerer
             End If
             Dim strAnswer As String = g_dicAnswer(objDlg)
             If strAnswer.StartsWith("{") Then
-                ' キー入力はメッセージループと同じ入口(PreProcessControlMessage)から渡す
-                Dim objMsg As Message = Message.Create(objDlg.ActiveControl.Handle, &H100, New IntPtr(If(strAnswer = "{ESC}", Keys.Escape, Keys.Enter)), IntPtr.Zero)
-                objDlg.ActiveControl.PreProcessControlMessage(objMsg)
+                GP_SendKey(objDlg, If(strAnswer = "{ESC}", Keys.Escape, Keys.Enter))
             ElseIf strAnswer.Length <> 0 Then
                 For Each objButton In {objDlg.Button1, objDlg.Button2, objDlg.Button3}
                     If objButton.Visible AndAlso objButton.Text = strAnswer Then objButton.PerformClick()
@@ -42,5 +45,11 @@ Friend Class clsAnswerer
 
     Public Sub Dispose() Implements IDisposable.Dispose
         g_objTimer.Dispose()
+    End Sub
+
+    ' キー入力はメッセージループと同じ入口(PreProcessControlMessage)から渡す
+    Friend Shared Sub GP_SendKey(objForm As Form, intKey As Keys)
+        Dim objMsg As Message = Message.Create(objForm.ActiveControl.Handle, &H100, New IntPtr(intKey), IntPtr.Zero)
+        objForm.ActiveControl.PreProcessControlMessage(objMsg)
     End Sub
 End Class
