@@ -170,7 +170,7 @@ Public Class MainFormTests
         Dim strArgFile As String = Path.Combine(g_strTemp, "arg.txt")
         Dim strOpener As String = Path.Combine(g_strTemp, "xdg-open")
         File.WriteAllText(strOpener, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & strArgFile & """" & vbLf)
-        Diagnostics.Process.Start("chmod", "+x """ & strOpener & """").WaitForExit()
+        Process.Start("chmod", "+x """ & strOpener & """").WaitForExit()
         Dim strPath As String = Environment.GetEnvironmentVariable("PATH")
         Try
             Using objForm = FP_OpenMainForm(), objAnswer As New clsAnswerer()
@@ -193,6 +193,38 @@ Public Class MainFormTests
         Finally
             Environment.SetEnvironmentVariable("PATH", strPath)
         End Try
+    End Sub
+
+    ' 画面が状態を変えるまで待つ
+    Private Shared Function FP_WaitState(objForm As Form, intState As FormWindowState) As FormWindowState
+        For i As Integer = 1 To 60
+            Application.DoEvents()
+            If objForm.WindowState = intState Then Exit For
+            Threading.Thread.Sleep(50)
+        Next
+        Return objForm.WindowState
+    End Function
+
+    <Fact>
+    Public Sub SecondStartRestoresTheMinimizedWindow()
+        ' 最小化にはウィンドウマネージャが要る
+        Using objWindowManager As Process = Process.Start("openbox")
+            Try
+                Threading.Thread.Sleep(1500)
+                Using objForm = FP_OpenMainForm()
+                    objForm.WindowState = FormWindowState.Minimized
+                    Assert.Equal(FormWindowState.Minimized, FP_WaitState(objForm, FormWindowState.Minimized))
+                    ' ２つ目の起動で、アプリケーションフレームワークが最初のプロセスに通知する
+                    GetType(Microsoft.VisualBasic.ApplicationServices.WindowsFormsApplicationBase).GetMethod("OnStartupNextInstance", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(
+                        Global.ExcelVBAMakeModuleList.My.MyProject.Application,
+                        {New Microsoft.VisualBasic.ApplicationServices.StartupNextInstanceEventArgs(New ObjectModel.ReadOnlyCollection(Of String)({}), True)})
+                    Assert.Equal(FormWindowState.Normal, FP_WaitState(objForm, FormWindowState.Normal))
+                End Using
+            Finally
+                objWindowManager.Kill()
+                objWindowManager.WaitForExit()
+            End Try
+        End Using
     End Sub
 
     <Fact>
