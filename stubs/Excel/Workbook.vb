@@ -3,28 +3,15 @@ Imports System.IO
 Imports OfficeOpenXml
 
 Public Class Workbooks
-    Implements IEnumerable
+    Inherits ExcelCollection(Of Workbook)
 
     Private ReadOnly g_objApplication As Application
-    Private ReadOnly g_lstBook As New List(Of Workbook)
     Private g_intBookNo As Integer = 0
 
     Friend Sub New(objApplication As Application)
+        MyBase.New(Function(b) b.Name)
         g_objApplication = objApplication
     End Sub
-
-    Public ReadOnly Property Count As Integer
-        Get
-            Return g_lstBook.Count
-        End Get
-    End Property
-
-    Default Public ReadOnly Property Item(Index As Object) As Workbook
-        Get
-            If TypeOf Index Is String Then Return g_lstBook.First(Function(b) b.Name = CStr(Index))
-            Return g_lstBook(CInt(Index) - 1)
-        End Get
-    End Property
 
     ' 新しいブック(3シート)
     Public Function Add(Optional Template As Object = Nothing) As Workbook
@@ -53,19 +40,15 @@ Public Class Workbooks
     End Function
 
     Private Function FP_Append(objBook As Workbook) As Workbook
-        g_lstBook.Add(objBook)
+        Append(objBook)
         g_objApplication.ActiveWorkbook = objBook
         Return objBook
     End Function
 
-    Friend Sub Remove(objBook As Workbook)
-        g_lstBook.Remove(objBook)
-        If g_objApplication.ActiveWorkbook Is objBook Then g_objApplication.ActiveWorkbook = g_lstBook.LastOrDefault()
+    Friend Overrides Sub Remove(objBook As Workbook)
+        MyBase.Remove(objBook)
+        If g_objApplication.ActiveWorkbook Is objBook Then g_objApplication.ActiveWorkbook = g_lstItem.LastOrDefault()
     End Sub
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return g_lstBook.ToArray().GetEnumerator()
-    End Function
 End Class
 
 Public Class Workbook
@@ -110,32 +93,46 @@ Public Class Workbook
 End Class
 
 Public Class Worksheets
+    Inherits ExcelCollection(Of Worksheet)
+
+    Friend Sub New()
+        MyBase.New(Function(s) s.Name)
+    End Sub
+End Class
+
+' 一覧の共通部分: 件数、番号(1から)または名前で参照、For Each で列挙
+Public MustInherit Class ExcelCollection(Of T)
     Implements IEnumerable
 
-    Private ReadOnly g_lstSheet As New List(Of Worksheet)
+    Friend ReadOnly g_lstItem As New List(Of T)
+    Private ReadOnly g_fncName As Func(Of T, String)
+
+    Friend Sub New(fncName As Func(Of T, String))
+        g_fncName = fncName
+    End Sub
 
     Public ReadOnly Property Count As Integer
         Get
-            Return g_lstSheet.Count
+            Return g_lstItem.Count
         End Get
     End Property
 
-    Default Public ReadOnly Property Item(Index As Object) As Worksheet
+    Default Public ReadOnly Property Item(Index As Object) As T
         Get
-            If TypeOf Index Is String Then Return g_lstSheet.First(Function(s) s.Name = CStr(Index))
-            Return g_lstSheet(CInt(Index) - 1)
+            If TypeOf Index Is String Then Return g_lstItem.First(Function(i) g_fncName(i) = CStr(Index))
+            Return g_lstItem(CInt(Index) - 1)
         End Get
     End Property
 
-    Friend Sub Append(objSheet As Worksheet)
-        g_lstSheet.Add(objSheet)
+    Friend Sub Append(objItem As T)
+        g_lstItem.Add(objItem)
     End Sub
 
-    Friend Sub Remove(objSheet As Worksheet)
-        g_lstSheet.Remove(objSheet)
+    Friend Overridable Sub Remove(objItem As T)
+        g_lstItem.Remove(objItem)
     End Sub
 
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return g_lstSheet.ToArray().GetEnumerator()
+        Return g_lstItem.ToArray().GetEnumerator()
     End Function
 End Class

@@ -15,10 +15,7 @@ Public Class MainFormTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each objForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            objForm.Close()
-        Next
-        Directory.Delete(g_strTemp, True)
+        GP_CleanUp(g_strTemp)
     End Sub
 
     ' プログラムの起動オブジェクト(My.MyApplication)からメイン画面を開く

@@ -12,10 +12,7 @@ Public Class ScanJobTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each objForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            objForm.Close()
-        Next
-        Directory.Delete(g_strRoot, True)
+        GP_CleanUp(g_strRoot)
     End Sub
 
     ' EPPlus で VBA 付きのブックを作成(シート名 → コード名はシート順に Sheet1, Sheet2…)

@@ -53,3 +53,13 @@ Friend Class clsAnswerer
         objForm.ActiveControl.PreProcessControlMessage(objMsg)
     End Sub
 End Class
+
+Friend Module modTestHelper
+    ' テストで開いた画面を閉じ、一時フォルダを削除する
+    Friend Sub GP_CleanUp(strFolder As String)
+        For Each objForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            objForm.Close()
+        Next
+        IO.Directory.Delete(strFolder, True)
+    End Sub
+End Module
