@@ -42,8 +42,8 @@ End Class
 
 Public Class FormatCondition
     Friend ReadOnly Property AppliesTo As Range
-    Public ReadOnly Property [Type] As Integer
-    Public ReadOnly Property Formula1 As String
+    Friend ReadOnly Property [Type] As Integer
+    Friend ReadOnly Property Formula1 As String
     Public ReadOnly Property Borders As New Borders()
     Public ReadOnly Property Font As New Font()
     Public ReadOnly Property Interior As New Interior()

@@ -9,7 +9,6 @@ Public Class Workbooks
     Private g_intBookNo As Integer = 0
 
     Friend Sub New(objApplication As Application)
-        MyBase.New(Function(b) b.Name)
         g_objApplication = objApplication
     End Sub
 
@@ -94,22 +93,13 @@ End Class
 
 Public Class Worksheets
     Inherits ExcelCollection(Of Worksheet)
-
-    Friend Sub New()
-        MyBase.New(Function(s) s.Name)
-    End Sub
 End Class
 
-' 一覧の共通部分: 件数、番号(1から)または名前で参照、For Each で列挙
+' 一覧の共通部分: 件数、番号(1から)で参照、For Each で列挙
 Public MustInherit Class ExcelCollection(Of T)
     Implements IEnumerable
 
     Friend ReadOnly g_lstItem As New List(Of T)
-    Private ReadOnly g_fncName As Func(Of T, String)
-
-    Friend Sub New(fncName As Func(Of T, String))
-        g_fncName = fncName
-    End Sub
 
     Public ReadOnly Property Count As Integer
         Get
@@ -119,7 +109,6 @@ Public MustInherit Class ExcelCollection(Of T)
 
     Default Public ReadOnly Property Item(Index As Object) As T
         Get
-            If TypeOf Index Is String Then Return g_lstItem.First(Function(i) g_fncName(i) = CStr(Index))
             Return g_lstItem(CInt(Index) - 1)
         End Get
     End Property

@@ -12,7 +12,7 @@ Public Class Worksheet
     Public Property Name As String
     Friend ReadOnly Property CodeName As String
     Public ReadOnly Property PageSetup As New PageSetup()
-    Public Property AutoFilterMode As Boolean
+    Friend Property AutoFilterMode As Boolean
 
     Friend Sub New(objBook As Workbook, strName As String, strCodeName As String)
         g_objBook = objBook
@@ -125,8 +125,8 @@ End Class
 Public Class Range
     Private ReadOnly g_objSheet As Worksheet
     Private ReadOnly g_blnRows As Boolean
-    Public ReadOnly Property Row As Integer
-    Public ReadOnly Property Column As Integer
+    Friend ReadOnly Property Row As Integer
+    Friend ReadOnly Property Column As Integer
     Friend ReadOnly Property LastRow As Integer
     Friend ReadOnly Property LastColumn As Integer
 
