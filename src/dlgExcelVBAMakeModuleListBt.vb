@@ -146,6 +146,8 @@ Friend Class dlgExcelVBAMakeModuleListBt
         '  ファイルの検証
         '--------------------------------------------------
         GP_BatchMainProc()
+        ' 途中終了でもExcel利用処理中スイッチを戻す
+        g_swExcelDuringProc = False
 
         '------------------------------------------------------------
         '  フォームを閉じる

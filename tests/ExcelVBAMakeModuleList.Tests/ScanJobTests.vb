@@ -34,6 +34,7 @@ Public Class ScanJobTests
     ' メイン画面から処理開始し、Excel の代替ウィンドウに表示された一覧(見出し行 + 各行)を返す
     Private g_lstTitle As List(Of String)
     Private g_objAnswer As clsAnswerer
+    Private g_blnClosedByEscape As Boolean
 
     Private Function FP_RunJob(blnAllTotal As Boolean, Optional blnXlsm As Boolean = True) As List(Of String)
         Using objForm = MainFormTests.FP_OpenMainForm()
@@ -45,7 +46,8 @@ Public Class ScanJobTests
             objForm.BTN_OK.PerformClick()
             g_objAnswer.Dispose()
             g_lstTitle = objForm.CBO_SYSTEM_TITLE.Items.Cast(Of String).ToList()
-            objForm.Close()
+            clsAnswerer.GP_SendKey(objForm, Keys.Escape)
+            g_blnClosedByEscape = Not objForm.Visible
         End Using
         Dim objWindow As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Text.EndsWith(" - Excel"))
         If objWindow Is Nothing Then Return Nothing
@@ -124,6 +126,8 @@ Public Class ScanJobTests
         Assert.Null(FP_RunJob(False, blnXlsm:=False))
         Assert.Equal("指定のフォルダには探索対象のファイルがありません。", g_objAnswer.Messages.Last())
         Assert.DoesNotContain("テスト", g_lstTitle)
+        ' 処理が途中で終わっても[ESC]で画面を閉じられる
+        Assert.True(g_blnClosedByEscape)
     End Sub
 
 End Class
