@@ -10,18 +10,6 @@ Module modMessageBox2
         Return objOwner IsNot Nothing AndAlso Not objOwner.IsDisposed AndAlso objOwner.Visible
     End Function
 
-    ' ボタンの表示数
-    Private Function FP_GetButtonCount(ByVal objButtons As MessageBoxButtons) As Integer
-        Select Case objButtons
-            Case MessageBoxButtons.OK
-                Return 1
-            Case MessageBoxButtons.AbortRetryIgnore, MessageBoxButtons.YesNoCancel
-                Return 3
-            Case Else
-                Return 2
-        End Select
-    End Function
-
     ' ボタンの表示・キャプション・戻り値(Tag)を設定
     Friend Sub GP_SelectButtons(ByVal objDlg As dlgMessageBox2R, ByVal objButtons As MessageBoxButtons)
         Dim tblText() As String
@@ -76,15 +64,12 @@ Module modMessageBox2
     ' 表示するボタンを下部パネルの中央に並べる
     Friend Sub GP_AdjustButtons(ByVal objPanel As Panel, ByVal objButton1 As Button, ByVal objButton2 As Button, ByVal objButton3 As Button, _
                                 ByVal objButtons As MessageBoxButtons, ByVal intSpace As Integer, ByVal intMargin As Integer)
-        Dim tblButton() As Button = {objButton1, objButton2, objButton3}
-        Dim intCount As Integer = FP_GetButtonCount(objButtons)
-        Dim intWidth As Integer = intSpace * (intCount - 1)
-        For i As Integer = 0 To intCount - 1
-            intWidth += tblButton(i).Width
-        Next
+        ' 表示するボタンは GP_SelectButtons が戻り値(Tag)を設定したもの
+        Dim tblButton() As Button = (From b In {objButton1, objButton2, objButton3} Where b.Tag IsNot Nothing).ToArray()
+        Dim intWidth As Integer = intSpace * (tblButton.Length - 1) + tblButton.Sum(Function(b) b.Width)
         Dim intLeft As Integer = Math.Max(intMargin, (objPanel.Width - intWidth) \ 2)
-        For i As Integer = 0 To intCount - 1
-            With tblButton(i)
+        For Each objButton As Button In tblButton
+            With objButton
                 .Anchor = AnchorStyles.Bottom
                 .Location = New Point(intLeft, objPanel.Top + (objPanel.Height - .Height) \ 2)
                 intLeft += .Width + intSpace
