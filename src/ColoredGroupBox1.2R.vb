@@ -61,11 +61,15 @@ Public Class ColoredGroupBox1
                            ButtonBorderStyle.Solid)
 
         '文字列の後ろを四角で塗りつぶす
-        e.Graphics.FillRectangle(New SolidBrush(Me.BackColor), rctRectangle)
+        Using objBrush As New SolidBrush(Me.BackColor)
+            e.Graphics.FillRectangle(objBrush, rctRectangle)
+        End Using
 
         'Groupboxのテキストをクライアントのテキスト表示領域に書く
-        e.Graphics.DrawString(Me.Text, Me.Font, _
-                       New SolidBrush(Me.ForeColor), rctRectangle)
+        Using objBrush As New SolidBrush(Me.ForeColor)
+            e.Graphics.DrawString(Me.Text, Me.Font, _
+                           objBrush, rctRectangle)
+        End Using
 
     End Sub
 

@@ -66,7 +66,8 @@ Public Class TXT_PATHNAME
         ' Recomputes the byte budget for shortened paths from the new width.
         g_intDispFileNameBytes = FP_GetLengthShowable(Me)
 
-        Me.ContextMenuStrip = New ContextMenuStrip
+        ' 空のメニューは最初の１回だけ作る(UseContextMenu の削除メニューを置き換えない)
+        If Me.ContextMenuStrip Is Nothing Then Me.ContextMenuStrip = New ContextMenuStrip
         Me.ToolTip1.SetToolTip(Me, g_strToolTipText)
     End Sub
 

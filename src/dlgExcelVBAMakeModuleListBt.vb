@@ -474,6 +474,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
                 Dim strComponentName As String = objVbCompo.Name
                 ' 各コンポーネントの処理
                 GP_ComponentProc(objFileInfo, objVbCompo, tblWork)
+                GP_ReleaseComObject(objVbCompo)
             Next
             ' 開放処理
             GP_ReleaseComObject(objVbCompo)
@@ -487,6 +488,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
             '  Excelブック開放
             objWbk.Saved = True
             objWbk.Close(False)
+            GP_ReleaseComObject(objWbk)
 
         End Try
         Dim intR As Integer = 0
@@ -949,9 +951,11 @@ Friend Class dlgExcelVBAMakeModuleListBt
         ReDim Preserve tblSheet(intItem)
         With tblSheet(intItem)
             '  経路
-            If objFileInfo.DirectoryName <> g_strRootPathname Then
+            ' ドライブ直下など末尾が区切り文字のルートは、区切り文字を除いて比べる
+            Dim strRootPath As String = g_strRootPathname.TrimEnd(System.IO.Path.DirectorySeparatorChar)
+            If objFileInfo.DirectoryName.TrimEnd(System.IO.Path.DirectorySeparatorChar) <> strRootPath Then
                 .SubFolder = _
-                    objFileInfo.DirectoryName.Substring(g_strRootPathname.Length + 1)
+                    objFileInfo.DirectoryName.Substring(strRootPath.Length + 1)
             End If
             '  ファイル名
             .Filename = objFileInfo.Name

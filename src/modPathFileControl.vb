@@ -144,7 +144,7 @@ Module modPathFileControl
         ' is not touched. A grid with no columns throws here.
         Dim objTextBox As New TextBox
 
-        Dim varFont As Drawing.Font = objDGV.Columns(0).DefaultCellStyle.Font, intWidth As Integer
+        Dim varFont As Drawing.Font = If(objDGV.Columns(0).DefaultCellStyle.Font, objDGV.Font), intWidth As Integer
         intWidth = objDGV.Columns(0).Width - 6
         objTextBox.Font = varFont
         objTextBox.Width = intWidth

@@ -113,6 +113,11 @@ Public Class MainFormTests
             GP_Drop(objForm, g_strFolderA, g_strFolderB)
             Assert.Equal(g_strFolderB, objForm.CCN_PATHNAME.PathName)
             Assert.Equal("１フォルダのみドラッグして下さい。", objAnswer.Messages.Last())
+            ' 消去メニューはサイズ変更後も残る
+            objForm.CCN_PATHNAME.UseContextMenu = True
+            objForm.CCN_PATHNAME.Width += 10
+            objForm.CCN_PATHNAME.ContextMenuStrip.Items(0).PerformClick()
+            Assert.Equal("", objForm.CCN_PATHNAME.PathName)
         End Using
     End Sub
 

@@ -36,10 +36,10 @@ Public Class ScanJobTests
     Private g_objAnswer As clsAnswerer
     Private g_blnClosedByEscape As Boolean
 
-    Private Function FP_RunJob(blnAllTotal As Boolean, Optional blnXlsm As Boolean = True) As List(Of String)
+    Private Function FP_RunJob(blnAllTotal As Boolean, Optional blnXlsm As Boolean = True, Optional strRoot As String = Nothing) As List(Of String)
         Using objForm = MainFormTests.FP_OpenMainForm()
             objForm.CBO_SYSTEM_TITLE.Text = "テスト"
-            objForm.CCN_PATHNAME.PathName = g_strRoot
+            objForm.CCN_PATHNAME.PathName = If(strRoot, g_strRoot)
             objForm.CHK_ALL_TOTAL.Checked = blnAllTotal
             objForm.CHK_EXT_XLSM.Checked = blnXlsm
             g_objAnswer = New clsAnswerer("はい")
@@ -56,6 +56,7 @@ Public Class ScanJobTests
         For Each objRow As DataGridViewRow In objGrid.Rows
             lstRow.Add(String.Join("|", From c In objRow.Cells.Cast(Of DataGridViewCell) Select If(CStr(c.Value), "")))
         Next
+        objWindow.Close()
         Return lstRow
     End Function
 
@@ -87,6 +88,8 @@ Public Class ScanJobTests
             "|||※総合計||=SUMIF(R2C4:R[-1]C4,""※合計"",R2C)|=SUMIF(R2C4:R[-1]C4,""※合計"",R2C)|=SUMIF(R2C4:R[-1]C4,""※合計"",R2C)|" & strRate & "|"},
             lstRow)
         Assert.Contains("テスト", g_lstTitle)
+        ' ルートが区切り文字で終わっても(ドライブ直下など)同じ一覧
+        Assert.Equal(lstRow, FP_RunJob(True, strRoot:=g_strRoot & Path.DirectorySeparatorChar))
     End Sub
 
     <Fact>
