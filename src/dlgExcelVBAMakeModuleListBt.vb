@@ -343,9 +343,9 @@ Friend Class dlgExcelVBAMakeModuleListBt
                 ' ヘッダーに出力日時を設定（Microsoft Office 2000 以降で対応）
                 Try
                     With .PageSetup
-                        .LeftHeader = "&""" & "ＭＳ Ｐゴシック" & """&9 " & _
+                        .LeftHeader = "&""" & g_cnsStdFontNameP & """&9 " & _
                                         g_strSystemTitle
-                        .RightHeader = "&""" & "ＭＳ ゴシック" & """&9 " & _
+                        .RightHeader = "&""" & g_cnsStdFontName & """&9 " & _
                                         Now().ToString()
                     End With
                 Catch ex As Exception
@@ -596,7 +596,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
         Dim blnSaveCellStyle As Integer = objExcel.ReferenceStyle
         ' The conditional-format formulas are written in R1C1 notation, so the reference style
         ' must be R1C1 while they are added.
-        objExcel.ReferenceStyle = -4150S                ' xlR1C1
+        objExcel.ReferenceStyle = xlR1C1
 
         '  シート設定
         GP_SetUpSheet(objExcel, objSH0)
@@ -621,7 +621,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
             ' rather than assumed.
             g_intExcelRowCount = .Rows.Count
             With .Cells.Font
-                .Name = "ＭＳ ゴシック"
+                .Name = g_cnsStdFontName
                 .FontStyle = "標準"
                 .Size = 9
             End With
@@ -685,7 +685,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
                 .HorizontalAlignment = xlLeft
                 .VerticalAlignment = xlCenter
                 With .Font
-                    .Name = "ＭＳ Ｐゴシック"
+                    .Name = g_cnsStdFontNameP
                     .Size = 9
                 End With
             End With
@@ -706,7 +706,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
                 .HorizontalAlignment = xlCenter
                 .VerticalAlignment = xlCenter
                 With .Font
-                    .Name = "ＭＳ Ｐゴシック"
+                    .Name = g_cnsStdFontNameP
                     .FontStyle = "標準"
                     .Size = 9
                     .ColorIndex = 2
@@ -718,12 +718,12 @@ Friend Class dlgExcelVBAMakeModuleListBt
                 End With
                 With .Borders(xlInsideVertical)     '  垂直罫線
                     .LineStyle = xlContinuous
-                    .Weight = 1S                    ' xlHairline
+                    .Weight = xlHairline
                     .ColorIndex = xlAutomatic
                 End With
                 With .Interior
                     .ColorIndex = 23
-                    .Pattern = 1S                   ' xlSolid
+                    .Pattern = xlSolid
                     .PatternColorIndex = xlAutomatic
                 End With
                 .AutoFilter()
@@ -779,7 +779,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
                         .LineStyle = xlContinuous
                         .ThemeColor = 1
                         .TintAndShade = 0
-                        .Weight = 1S                        ' xlHairline
+                        .Weight = xlHairline
                     End With
                     .StopIfTrue = False
                 End With
@@ -819,7 +819,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
                         .LineStyle = xlContinuous
                         .ThemeColor = 1
                         .TintAndShade = 0
-                        .Weight = 1S                        ' xlHairline
+                        .Weight = xlHairline
                     End With
                     .StopIfTrue = False
                 End With
@@ -839,19 +839,19 @@ Friend Class dlgExcelVBAMakeModuleListBt
                         .LineStyle = xlContinuous
                         .ThemeColor = 1
                         .TintAndShade = -0.499984740745262
-                        .Weight = 1S                        ' xlHairline
+                        .Weight = xlHairline
                     End With
                     With .Borders(xlRight)
                         .LineStyle = xlContinuous
                         .ThemeColor = 1
                         .TintAndShade = -0.499984740745262
-                        .Weight = 1S                        ' xlHairline
+                        .Weight = xlHairline
                     End With
                     With .Borders(xlTop)
                         .LineStyle = xlContinuous
                         .ThemeColor = 1
                         .TintAndShade = -0.499984740745262
-                        .Weight = 1S                        ' xlHairline
+                        .Weight = xlHairline
                     End With
                     With .Interior
                         .PatternColorIndex = xlAutomatic
@@ -902,7 +902,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
                     .CenterVertically = False
                     .Orientation = xlLandscape                      ' 印刷の向き
                     .Draft = False                                  ' 印刷品質
-                    .PaperSize = 9S                                 ' 用紙サイズ
+                    .PaperSize = xlPaperA4                          ' 用紙サイズ
                     .FirstPageNumber = xlAutomatic                  ' 開始ページ番号
 
                     ' Zoom must be False for the FitToPages settings to apply; FitToPagesTall =
@@ -937,7 +937,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
             ' For Document components other than ThisWorkbook, the Name property goes into the
             ' remarks column. Because it has no "※" prefix it shows in normal colour, but
             ' g_cntError still counts it.
-            If intComponentType = 100 AndAlso strCompoName <> "ThisWorkbook" Then
+            If intComponentType = VBIDE.vbext_ComponentType.vbext_ct_Document AndAlso strCompoName <> "ThisWorkbook" Then
                 Dim objProp As VBIDE.Property
                 For Each objProp In objVbCompo.Properties
                     If objProp.Name = "Name" Then
@@ -1025,15 +1025,15 @@ Friend Class dlgExcelVBAMakeModuleListBt
 
     Private Function FP_GetTypeName(ByVal intType As Integer) As String
         Select Case intType
-            Case 1
+            Case VBIDE.vbext_ComponentType.vbext_ct_StdModule
                 Return "Module"                     ' 標準モジュール
-            Case 2
+            Case VBIDE.vbext_ComponentType.vbext_ct_ClassModule
                 Return "Class"                      ' クラスモジュール
-            Case 3
+            Case VBIDE.vbext_ComponentType.vbext_ct_MSForm
                 Return "UserForm"                   ' ユーザーフォーム
-            Case 11
+            Case VBIDE.vbext_ComponentType.vbext_ct_ActiveXDesigner
                 Return "ActiveX"                    ' ActiveXデザイナー
-            Case 100
+            Case VBIDE.vbext_ComponentType.vbext_ct_Document
                 Return "Document"                   ' Excelオブジェクト
             Case Else
                 ' Unknown component types keep their numeric ID so they still sort and show.

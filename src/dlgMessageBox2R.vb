@@ -6,7 +6,7 @@
 
 Friend Class dlgMessageBox2R
 
-    Private Shared ReadOnly g_cnsDefaultFont As New Font("ＭＳ ゴシック", 10)
+    Private Shared ReadOnly g_cnsDefaultFont As New Font(g_cnsStdFontName, 10)
     Private Const g_cnsCharLenMax As Integer = 300
 
     Private g_objOmitDoubleClick As clsOmitDoubleClick2

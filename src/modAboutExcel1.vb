@@ -468,7 +468,7 @@ Module modAboutExcel1
 		' adds 0.5. Anything else returns Nothing.
 		If strText.Length <> 0 AndAlso
 			DateTime.TryParse(strText, datDate) AndAlso
-			datDate >= #01/01/1900# AndAlso datDate <= #12/31/2049# Then
+			datDate >= g_cnsMinimumDate AndAlso datDate <= g_cnsMaximumDate Then
 			Return datDate.ToOADate()
 		End If
 		Return Nothing
