@@ -190,7 +190,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
         If tblFilename.Length = 0 Then
             MessageBox2.DialogShow(Me, _
                             "指定のフォルダには探索対象のファイルがありません。", _
-                            "ExcelVBAモジュール状況一覧", _
+                            g_cnsProgTitle, _
                             MessageBoxButtons.OK, _
                             MessageBoxIcon.Exclamation, _
                             MessageBoxDefaultButton.Button1)
@@ -364,7 +364,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
                                 "実際の件数は、" & tblSheet.Length.ToString() & _
                                 "件です。" & vbCrLf & "※Excelの収容限度を超え" & _
                                 "ました。", _
-                                "ExcelVBAモジュール状況一覧", _
+                                g_cnsProgTitle, _
                                 MessageBoxButtons.OK, _
                                 MessageBoxIcon.Exclamation, _
                                 MessageBoxDefaultButton.Button1)
@@ -422,7 +422,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
             MessageBox2.DialogShow(Me, _
                                         "フォルダの探索に失敗しました。(" & _
                                         ex.Message & ")", _
-                                        "ExcelVBAモジュール状況一覧", _
+                                        g_cnsProgTitle, _
                                         MessageBoxButtons.OK, _
                                         MessageBoxIcon.Error, _
                                         MessageBoxDefaultButton.Button1)
@@ -999,7 +999,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
                     "※セル内編集中、マクロ実行中の場合は状態解除後に再実行して下さい。"
             MessageBox2.DialogShow(Me, _
                                         strMSG, _
-                                        "ExcelVBAモジュール状況一覧", _
+                                        g_cnsProgTitle, _
                                         MessageBoxButtons.OK, _
                                         MessageBoxIcon.Error, _
                                         MessageBoxDefaultButton.Button1)

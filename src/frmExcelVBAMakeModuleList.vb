@@ -58,7 +58,7 @@ Public Class frmExcelVBAMakeModuleList
             ' taken, and a dropped file is ignored without a message.
             If files.Length > 1 Then
                 Call MessageBox2.DialogShow(Me, "１フォルダのみドラッグして下さい。",
-                                            "ExcelVBAMakeModuleList",
+                                            g_cnsProgID,
                                             MessageBoxButtons.OK,
                                             MessageBoxIcon.Exclamation,
                                             MessageBoxDefaultButton.Button1)
@@ -198,7 +198,7 @@ Public Class frmExcelVBAMakeModuleList
         ' survives.
         Call GP_ClearForm()
         Call GP_ShowCombo()
-        Me.STS_STATUS.Text = "タイトル、ルートフォルダを指定して「処理開始」をクリックして下さい。 (Ver" & My.Application.Info.Version.ToString & ")"
+        Me.STS_STATUS.Text = g_cnsGuide & " (Ver" & My.Application.Info.Version.ToString & ")"
         Me.CBO_SYSTEM_TITLE.Select()
         Me.Select()
         Me.g_objOmitDoubleClick.Shown = True
@@ -261,7 +261,7 @@ Public Class frmExcelVBAMakeModuleList
                 Dim intIndex As Integer = Me.CBO_SYSTEM_TITLE.SelectedIndex
                 If intIndex >= 0 Then
                     If MessageBox2.DialogShow(Me, "システムタイトル「" & Me.CBO_SYSTEM_TITLE.Text & "」を削除します。" & vbCrLf &
-                                               "よろしいですね？", "ExcelVBAモジュール状況一覧",
+                                               "よろしいですね？", g_cnsProgTitle,
                                                MessageBoxButtons.YesNo, MessageBoxIcon.Information,
                                                MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                         Me.g_objOmitDoubleClick.OmitDoubleClick = True
@@ -300,14 +300,14 @@ Public Class frmExcelVBAMakeModuleList
                 Try
                     If Environment.OSVersion.Platform = PlatformID.Unix Then
                         ' Mono のシェル実行では文書を開けないため、デスクトップの opener(xdg-open)に渡す
-                        System.Diagnostics.Process.Start("xdg-open", """" & IO.Path.Combine(sAppPath, "ExcelVBAモジュール状況一覧.txt") & """")
+                        System.Diagnostics.Process.Start("xdg-open", """" & IO.Path.Combine(sAppPath, g_cnsDocumentFile) & """")
                     Else
-                        System.Diagnostics.Process.Start(IO.Path.Combine(sAppPath, "ExcelVBAモジュール状況一覧.txt"))
+                        System.Diagnostics.Process.Start(IO.Path.Combine(sAppPath, g_cnsDocumentFile))
                     End If
                 Catch ex As Exception
                     Call MessageBox2.DialogShow(Me,
                                 ex.Message,
-                                "ExcelVBAモジュール状況一覧",
+                                g_cnsProgTitle,
                                 MessageBoxButtons.OK,
                                 MessageBoxIcon.Exclamation,
                                 MessageBoxDefaultButton.Button1)
@@ -331,7 +331,7 @@ Public Class frmExcelVBAMakeModuleList
                 "※処理中はMicrosoft Excel上で別の操作をしないで下さい。" & vbCrLf &
                 "　操作してしまうと内部動作の競合で異常終了する場合があります。" & vbCrLf &
                 Space(1)
-        If MessageBox2.DialogShow(Me, sMsg, "ExcelVBAモジュール状況一覧",
+        If MessageBox2.DialogShow(Me, sMsg, g_cnsProgTitle,
                                    MessageBoxButtons.YesNo, MessageBoxIcon.Information,
                                    MessageBoxDefaultButton.Button1) <> Windows.Forms.DialogResult.Yes Then
             Return
@@ -372,12 +372,12 @@ Public Class frmExcelVBAMakeModuleList
             If sngElapsed >= 10 Then
                 sMsg = "処理が終了しました。" & vbCrLf
                 sMsg &= "処理時間は " & sngElapsed.ToString("0.000") & "秒です。"
-                Call MessageBox2.DialogShowTm(Me, sMsg, 1, "ExcelVBAモジュール状況一覧",
+                Call MessageBox2.DialogShowTm(Me, sMsg, 1, g_cnsProgTitle,
                                         MessageBoxButtons.OK, MessageBoxIcon.Information,
                                         MessageBoxDefaultButton.Button1)
             End If
         End If
-        Me.STS_STATUS.Text = "タイトル、ルートフォルダを指定して「処理開始」をクリックして下さい。 (Ver" & My.Application.Info.Version.ToString & ")"
+        Me.STS_STATUS.Text = g_cnsGuide & " (Ver" & My.Application.Info.Version.ToString & ")"
         ' The owner references are pointed back to this form after the dialog closes.
         g_objOwnerForm = Me
         My.Application.TargetForm = Me
@@ -412,7 +412,7 @@ Public Class frmExcelVBAMakeModuleList
             Call GP_AppendMessage(sErrMsg, sMsg)
         End If
         If sErrMsg.Length <> 0 Then
-            Call MessageBox2.DialogShow(Me, sErrMsg, "ExcelVBAモジュール状況一覧",
+            Call MessageBox2.DialogShow(Me, sErrMsg, g_cnsProgTitle,
                                     MessageBoxButtons.OK, MessageBoxIcon.Exclamation,
                                     MessageBoxDefaultButton.Button1)
             Return False

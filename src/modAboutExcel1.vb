@@ -172,7 +172,7 @@ Module modAboutExcel1
 		Catch excp As Exception
 			g_strFatalErrMSG = "Excelワークブックが開けませんでした。" & vbCrLf & excp.Message & vbCrLf & vbCrLf & "※セル内編集中、マクロ実行中の場合は状態解除後に再実行して下さい。"
 			If blnDispFatalError Then
-				MessageBox2.DialogShow(OwnerWindow, g_strFatalErrMSG, "ExcelVBAモジュール状況一覧", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+				MessageBox2.DialogShow(OwnerWindow, g_strFatalErrMSG, g_cnsProgTitle, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
 			End If
 			' Quit only an instance this function started, so an attached Excel the user was
 			' working in keeps running.

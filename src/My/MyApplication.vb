@@ -46,7 +46,7 @@ Namespace My
                 strDetail = strDetail & "MethodName=" & e.Exception.TargetSite.Name & vbCrLf
                 strDetail = strDetail & "ClassName=" & e.Exception.TargetSite.DeclaringType.FullName
                 strMessage = "捕捉外のシステムエラー(例外)が発生しました。" & vbCrLf & vbCrLf & strDetail & vbCrLf & vbCrLf & "※発生原因が不明な場合はシステム管理者に連絡して下さい。"
-                modPathFileControl.MessageBox2.DialogShow(g_objTargetForm, strMessage, "ExcelVBAモジュール状況一覧", MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1)
+                modPathFileControl.MessageBox2.DialogShow(g_objTargetForm, strMessage, g_cnsProgTitle, MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1)
             Finally
                 End
             End Try
