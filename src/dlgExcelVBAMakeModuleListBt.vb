@@ -456,8 +456,6 @@ Friend Class dlgExcelVBAMakeModuleListBt
                 Return True
             Case 99                                      ' 処理続行不能終了
                 Return False
-            Case Else
-                Dim strBookName As String = CStr(objWbk.Name)
         End Select
 
         ' Starts empty (upper bound -1) so the sort and copy loops run zero times when a project
@@ -471,7 +469,6 @@ Friend Class dlgExcelVBAMakeModuleListBt
         Try
             objVBProject = objWbk.VBProject
             For Each objVbCompo In objVBProject.VBComponents
-                Dim strComponentName As String = objVbCompo.Name
                 ' 各コンポーネントの処理
                 GP_ComponentProc(objFileInfo, objVbCompo, tblWork)
                 GP_ReleaseComObject(objVbCompo)
@@ -541,7 +538,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
         For intR = 1 To intCntAllRow
             ' Each physical line is trimmed, so indentation never affects the blank or comment
             ' tests.
-            strRec = objCodeModule.Lines(intR, 1).Trim().ToString()
+            strRec = objCodeModule.Lines(intR, 1).Trim()
             Dim intLen As Integer = strRec.Length
             strRecU = strRec.ToUpper
             If intLen = 0 Then
@@ -933,7 +930,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
         If objVbCompo IsNot Nothing Then
             strCompoName = objVbCompo.Name
             intComponentType = CInt(objVbCompo.Type)
-            strTypeName = FP_GetTypeName(CInt(objVbCompo.Type))
+            strTypeName = FP_GetTypeName(intComponentType)
             ' For Document components other than ThisWorkbook, the Name property goes into the
             ' remarks column. Because it has no "※" prefix it shows in normal colour, but
             ' g_cntError still counts it.

@@ -345,7 +345,7 @@ Public Class frmExcelVBAMakeModuleList
         Me.Enabled = False
         Application.DoEvents()
         Using dlgTool As New dlgExcelVBAMakeModuleListBt()
-            dlgTool.prpSystemTitle = Me.CBO_SYSTEM_TITLE.Text.ToString.Trim
+            dlgTool.prpSystemTitle = Me.CBO_SYSTEM_TITLE.Text.Trim
             dlgTool.prpRootPathname = Me.CCN_PATHNAME.PathName
             dlgTool.prpExtXls = Me.CHK_EXT_XLS.Checked
             dlgTool.prpExtXla = Me.CHK_EXT_XLA.Checked
@@ -393,7 +393,7 @@ Public Class frmExcelVBAMakeModuleList
         Dim sErrMsg As String = String.Empty
         Dim sMsg As String
         '　システムタイトル
-        If Me.CBO_SYSTEM_TITLE.Text.ToString.Trim.Length = 0 Then
+        If Me.CBO_SYSTEM_TITLE.Text.Trim.Length = 0 Then
             sMsg = "「システムタイトル」が入力されていません。"
             Call GP_AppendMessage(sErrMsg, sMsg)
         End If
@@ -463,7 +463,7 @@ Public Class frmExcelVBAMakeModuleList
     ''' that entry, and an unknown folder is appended.
     ''' </summary>
     Private Sub GP_AddSystemTitle()
-        Dim sTitle As String = Me.CBO_SYSTEM_TITLE.Text.ToString.Trim
+        Dim sTitle As String = Me.CBO_SYSTEM_TITLE.Text.Trim
         Dim sRootPathname As String = Me.CCN_PATHNAME.PathName
         Dim ix As Integer = 0
         Do While ix <= Me.g_tblSystem.GetUpperBound(0)

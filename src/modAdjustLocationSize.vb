@@ -62,7 +62,6 @@ Module modAdjustLocationSize
         If FP_CheckEnableAdjust(objForm, objSettingLocation) = False Then Exit Sub
         Dim objTargetSize As Size = objForm.Size
         Dim objNewLocation As Point = objSettingLocation
-        Dim objTargetRight As Point = New Point(objNewLocation.X + objTargetSize.Width, objNewLocation.Y + objTargetSize.Height)
         Dim objMainScreen As Screen = Nothing
         If FP_CheckFormInScreens(objNewLocation, objTargetSize, objMainScreen) = False AndAlso objMainScreen IsNot Nothing Then
             With objMainScreen.WorkingArea
@@ -81,7 +80,6 @@ Module modAdjustLocationSize
         If FP_CheckEnableAdjust(objForm, objSettingLocation) = False Then Exit Sub
         Dim objTargetSize As Size = objForm.Size
         Dim objNewLocation As Point = objSettingLocation
-        Dim objTargetRight As Point = New Point(objNewLocation.X + objTargetSize.Width, objNewLocation.Y + objTargetSize.Height)
         If FP_CheckFormInScreens(objNewLocation, objTargetSize) = False Then
             With objOwnerForm
                 '要求された位置はスクリーン外だった場合は、親フォームの中央に表示する
