@@ -590,7 +590,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
         objSH0 = objWBK.Worksheets(1)
 
         ' セル参照のスタイルを【R1C1形式】へ切り替える
-        Dim blnSaveCellStyle As Integer = objExcel.ReferenceStyle
+        Dim intSaveCellStyle As Integer = objExcel.ReferenceStyle
         ' The conditional-format formulas are written in R1C1 notation, so the reference style
         ' must be R1C1 while they are added.
         objExcel.ReferenceStyle = xlR1C1
@@ -600,9 +600,9 @@ Friend Class dlgExcelVBAMakeModuleListBt
 
         'Excel 2007 以降の条件付き書式の範囲が共通化した件への対応
 
-        If objExcel.ReferenceStyle <> blnSaveCellStyle Then
+        If objExcel.ReferenceStyle <> intSaveCellStyle Then
             ' セル参照のスタイルを戻す（上記の不具合への対応）
-            objExcel.ReferenceStyle = blnSaveCellStyle
+            objExcel.ReferenceStyle = intSaveCellStyle
         End If
         objSH0.Activate()
         objExcel.DisplayAlerts = True
@@ -828,7 +828,7 @@ Friend Class dlgExcelVBAMakeModuleListBt
             '  合計行へ色替え
             With .Columns("$C:$I")
                 ' Total rows are found by the column D labels, so these strings must match those
-                ' written at 393 and 404.
+                ' written in GP_BatchMainProc.
                 .FormatConditions.Add(Type:=xlExpression, _
                             Formula1:="=AND(ROW()>1,OR(RC4=""※合計"",RC4=""※総合計""))")
                 With .FormatConditions(.FormatConditions.Count)

@@ -368,10 +368,10 @@ Public Class frmExcelVBAMakeModuleList
         If intReturnValue = 1 Then
             ' The elapsed time is shown only for runs of 10 seconds or more, with three decimals.
             ' For example, 12.3456 s is shown as "12.346".
-            Dim sngElapsed As Double = (Now - CurrentTime).TotalSeconds
-            If sngElapsed >= 10 Then
+            Dim dblElapsed As Double = (Now - CurrentTime).TotalSeconds
+            If dblElapsed >= 10 Then
                 sMsg = "処理が終了しました。" & vbCrLf
-                sMsg &= "処理時間は " & sngElapsed.ToString("0.000") & "秒です。"
+                sMsg &= "処理時間は " & dblElapsed.ToString("0.000") & "秒です。"
                 Call MessageBox2.DialogShowTm(Me, sMsg, 1, g_cnsProgTitle,
                                         MessageBoxButtons.OK, MessageBoxIcon.Information,
                                         MessageBoxDefaultButton.Button1)
